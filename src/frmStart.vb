@@ -16,6 +16,14 @@ Public Class frmStart
             End
         End If
 
+        ' ── /apitest opens the API test window in this form's place ────────────
+        If My.Application.CommandLineArgs.Contains("/apitest") Then
+            Dim f As New Form1
+            f.Show()
+            Me.Close()
+            Return
+        End If
+
         ' ── League / Season from My.Settings ───────────────────────────────────
         lblLastLeague.Text = My.Settings.selectedLeagueName
         lblLastSeason.Text = My.Settings.selectedSeasonName
