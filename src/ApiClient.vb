@@ -55,6 +55,10 @@ Public Class ApiClient
         Using reader = JsonReaderWriterFactory.CreateJsonReader(Encoding.UTF8.GetBytes(json), XmlDictionaryReaderQuotas.Max)
             root = XElement.Load(reader)
         End Using
+        ' A JSON null loads as an element with empty text, which the JSON writer refuses to write.
+        For Each e In root.DescendantsAndSelf().Where(Function(x) CStr(x.Attribute("type")) = "null").ToList()
+            e.RemoveNodes()
+        Next
         Using ms As New IO.MemoryStream()
             Using writer = JsonReaderWriterFactory.CreateJsonWriter(ms, New UTF8Encoding(False), False, True, "  ")
                 root.WriteTo(writer)
