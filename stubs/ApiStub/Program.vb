@@ -74,17 +74,18 @@ Module Program
             Case "public/leagues"
                 Return List(Items(data, "leagues"))
             Case "public/leagues/*/teams", "public/leagues/*/seasons"
-                If Not Items(data, "leagues").Any(Function(l) Field(l, "guid") = id) Then Return Nothing
+                If Not Holds(data, "leagues", id) Then Return Nothing
                 Return List(Items(data, parts(3)).Where(Function(e) Field(e, "leagueId") = id))
             Case "public/games"
                 Dim leagueId = request.QueryString("leagueId")
                 Dim teamIds = If(request.QueryString("teamIds"), "").Split(","c)
+                If Not Holds(data, "leagues", leagueId) Then Return Nothing
                 Return List(Items(data, "games").Where(
                     Function(g) Field(g, "leagueId") = leagueId AndAlso
                                 (teamIds.Contains(g.Element("homeTeam")?.Element("id")?.Value) OrElse
                                  teamIds.Contains(g.Element("awayTeam")?.Element("id")?.Value))))
             Case "public/teams/*/players"
-                If Not Items(data, "teams").Any(Function(t) Field(t, "guid") = id) Then Return Nothing
+                If Not Holds(data, "teams", id) Then Return Nothing
                 Return List(Items(data, "players").Where(
                     Function(p) p.Element("teams").Elements().Any(Function(t) Field(t, "guid") = id)))
             Case "player-stats/*/stat-line"
@@ -107,6 +108,10 @@ Module Program
 
     Private Function Items(data As XElement, name As String) As IEnumerable(Of XElement)
         Return If(data.Element(name)?.Elements(), Enumerable.Empty(Of XElement)())
+    End Function
+
+    Private Function Holds(data As XElement, name As String, guid As String) As Boolean
+        Return Items(data, name).Any(Function(e) Field(e, "guid") = guid)
     End Function
 
     Private Function Field(e As XElement, name As String) As String
