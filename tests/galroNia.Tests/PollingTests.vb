@@ -91,25 +91,37 @@ Public Class PollingTests
     <Fact>
     Public Sub FailingUrlSkipsTheExportUntilACleanTick()
         _session.SelectGame()
+        Dim prod = AppSettings.Default.ProdBaseUrl
         Dim polling = StartPolling()
         Try
             Dim json = File.ReadAllText(JsonPath)
             Dim xml = File.ReadAllText(XmlPath)
             polling.WindowState = FormWindowState.Minimized
             WaitFor(Function() Not polling.Visible)
+
             Pause(polling)
             AppSettings.Default.selectedGameGUID = "no-such-game"
             polling.tmrPoll.Enabled = True
             WaitFor(Function() polling.txtDebug.Text.Contains("Export skipped"))
-
             Assert.Contains("returned HTTP 404", polling.txtDebug.Text)
             Assert.Equal("gartaNo Polling — URL error; export paused", polling.notifyIcon.Text)
+
+            Pause(polling)
+            polling.txtDebug.Clear()
+            AppSettings.Default.selectedGameGUID = Session.RamsAtOtters
+            AppSettings.Default("ProdBaseUrl") = AppSettings.Default.StagingBaseUrl
+            polling.tmrPoll.Enabled = True
+            WaitFor(Function() polling.txtDebug.Text.Contains("Export skipped"))
+            Assert.Contains("could not load", polling.txtDebug.Text)
             Assert.Equal(json, File.ReadAllText(JsonPath))
             Assert.Equal(xml, File.ReadAllText(XmlPath))
 
-            AppSettings.Default.selectedGameGUID = Session.RamsAtOtters
+            Pause(polling)
+            AppSettings.Default("ProdBaseUrl") = prod
+            polling.tmrPoll.Enabled = True
             WaitFor(Function() polling.notifyIcon.Text = "gartaNo Polling")
         Finally
+            AppSettings.Default("ProdBaseUrl") = prod
             StopPolling(polling)
         End Try
     End Sub
