@@ -22,6 +22,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ContinueAndEditOpenTheirFormInStartsPlace()
+        For Each button In {"btnContinue_Click", "bntEdit_Click"}
+            Dim start As New frmStart
+            Invoke(start, button, start, EventArgs.Empty)
+            Assert.True(start.IsDisposed)
+            Dim opened = Application.OpenForms.Cast(Of Form)().Single()
+            Assert.IsType(If(button = "bntEdit_Click", GetType(frmSettings), GetType(frmPolling)), opened)
+            opened.Close()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ApiTestSwitchStaysBehindTheWarrantyCheck()
         Using program = Process.Start(New ProcessStartInfo("mono", "galroNia.exe /apitest") With {.WorkingDirectory = _session.Bin, .UseShellExecute = False})
             Dim box As String = Nothing
