@@ -70,7 +70,7 @@ Public Class PollingTests
             Assert.Equal("true", pete.Element("atBat").Value)
             Assert.Equal("4", pete.Element("lineUpSlot").Value)
             Dim seasonal = pete.Element("seasonalBattingStats").Element("RATES")
-            Assert.Equal({".179", "string"}, {seasonal.Element("AVG").Value, seasonal.Attribute("type").Value.Replace("object", "") & seasonal.Element("AVG").Attribute("type").Value})
+            Assert.Equal({".179", "string"}, {seasonal.Element("AVG").Value, seasonal.Element("AVG").Attribute("type").Value})
             Assert.Equal("28", pete.Element("seasonalBattingStats").Element("AB").Value)
             Assert.Equal("2", pete.Element("battingStats").Element("AB").Value)
             Assert.Equal("Quinn Reyes", game.Element("latest").Element("onDeck").Value)
