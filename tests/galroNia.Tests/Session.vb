@@ -106,7 +106,7 @@ Friend Module Ui
     ''' wait.
     ''' </summary>
     Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30)
-        If SynchronizationContext.Current Is Nothing OrElse Not TypeOf SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
+        If Not TypeOf SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
             SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         End If
         Dim deadline = DateTime.Now.AddSeconds(seconds)
@@ -129,7 +129,7 @@ Friend Module Ui
                 Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
                 If box Is Nothing Then Return
                 timer.Stop()
-                seen = box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                seen = box.Text & ": " & CStr(Field(box, "msgbox_text"))
                 box.DialogResult = answer
             End Sub
         timer.Start()
