@@ -102,4 +102,18 @@ Public Class SettingsTests
         Dim polling = Application.OpenForms.OfType(Of frmPolling)().Single()
         polling.Close()
     End Sub
+
+    <Fact>
+    Public Sub APickedLeagueIsThereAtTheNextStart()
+        Assert.Equal(Session.NorthernValley, Run("pick " & CStr(AppSettings.Default("ProdBaseUrl"))))
+        Assert.Equal(Session.NorthernValley, Run(""))
+    End Sub
+
+    Private Function Run(arguments As String) As String
+        Using program = Process.Start(New ProcessStartInfo("mono", "galroNia.Tests.exe " & arguments) With {
+            .WorkingDirectory = _session.Bin, .UseShellExecute = False, .RedirectStandardOutput = True})
+            Run = program.StandardOutput.ReadToEnd()
+            program.WaitForExit()
+        End Using
+    End Function
 End Class
