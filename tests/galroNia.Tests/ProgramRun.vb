@@ -14,7 +14,7 @@ Module ProgramRun
             AppSettings.Default("ProdBaseUrl") = args(1)
             settings.btnFindLeagues.PerformClick()
             WaitFor(Function() settings.dgvLeagues.Rows.Count > 0)
-            settings.dgvLeagues.CurrentCell = settings.dgvLeagues.Rows(1).Cells(0)
+            Pick(settings.dgvLeagues, 1)
         End If
         Console.Write(settings.txtSelectedLeagueID.Text)
     End Sub

@@ -139,6 +139,11 @@ Friend Module Ui
         Return seen
     End Function
 
+    ''' <summary>Picks a row as a click on it does, which raises the grid's SelectionChanged.</summary>
+    Sub Pick(grid As DataGridView, index As Integer)
+        grid.CurrentCell = grid.Rows(index).Cells(0)
+    End Sub
+
     Function Field(target As Object, name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function

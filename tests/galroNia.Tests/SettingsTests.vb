@@ -14,10 +14,6 @@ Public Class SettingsTests
         Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Name").Value)).ToArray()
     End Function
 
-    Private Shared Sub Pick(grid As DataGridView, index As Integer)
-        grid.CurrentCell = grid.Rows(index).Cells(0)
-    End Sub
-
     <Fact>
     Public Sub FindLeaguesListsThemByNameAndSavesTheSelection()
         Using settings As New frmSettings
