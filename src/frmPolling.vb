@@ -506,7 +506,7 @@ Public Class frmPolling
             If String.IsNullOrEmpty(slot.PlayerId) Then Continue For
 
             Dim match = roster.FirstOrDefault(
-                Function(p) p.Guid = slot.PlayerId)
+                Function(p) String.Equals(p.Guid, slot.PlayerId, StringComparison.OrdinalIgnoreCase))
 
             If match IsNot Nothing Then
                 match.LineUpSlot = slot.Slot

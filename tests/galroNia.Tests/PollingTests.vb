@@ -56,6 +56,8 @@ Public Class PollingTests
 
     <Fact>
     Public Sub FullCycleExportsRostersLineupStatsAndTheBatterOnce()
+        ' The lineup names Pete Parker by his id in upper case; he is still the one roster player.
+        _session.UseData("""player_id"": """ & Session.PeteParker, """player_id"": """ & Session.PeteParker.ToUpperInvariant())
         _session.SelectGame(debug:=True)
         Dim polling = StartPolling()
         Try
