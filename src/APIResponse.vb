@@ -133,13 +133,12 @@ Public Class ExportData
 
     Private Shared Function FormatSlashLineJson(json As String) As String
         For Each field In _slashLineFields
-            Dim name As String = field
             ' Only bare numbers after the key match. A value that is already quoted has no digit
             ' right after the colon and is left as it is.
-            Dim pattern As String = """" & name & """:\s*(-?\d+(?:\.\d+)?)"
+            Dim pattern As String = """" & field & """:\s*(-?\d+(?:\.\d+)?)"
             json = Text.RegularExpressions.Regex.Replace(json,
                 pattern,
-                Function(m) """" & name & """:""" & FormatSlashLine(m.Groups(1).Value) & """")
+                Function(m) """" & field & """:""" & FormatSlashLine(m.Groups(1).Value) & """")
         Next
         Return json
     End Function
