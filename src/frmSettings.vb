@@ -136,7 +136,7 @@ Public Class frmSettings
             Dim path As String = "/public/games?leagueId=" & leagueGuid & "&teamIds=" & teamGuid
             Dim result As ApiResult = Await ApiClient.GetAsync(ApiClient.ApiEnvironment.Prod, path)
             If Not result.IsSuccess Then
-                MessageBox.Show("HTTP " & CStr(result.StatusCode) & " " & result.ReasonPhrase, "Find Games failed")
+                MessageBox.Show("HTTP " & result.StatusCode & " " & result.ReasonPhrase, "Find Games failed")
                 Return
             End If
 
@@ -160,7 +160,7 @@ Public Class frmSettings
         Try
             Dim result As ApiResult = Await ApiClient.GetAsync(ApiClient.ApiEnvironment.Prod, "/public/leagues")
             If Not result.IsSuccess Then
-                MessageBox.Show("HTTP " & CStr(result.StatusCode) & " " & result.ReasonPhrase, "Find Leagues failed")
+                MessageBox.Show("HTTP " & result.StatusCode & " " & result.ReasonPhrase, "Find Leagues failed")
                 Return
             End If
 
@@ -185,7 +185,7 @@ Public Class frmSettings
         Try
             Dim result As ApiResult = Await ApiClient.GetAsync(ApiClient.ApiEnvironment.Prod, "/public/leagues/" & leagueGuid & "/seasons")
             If Not result.IsSuccess Then
-                MessageBox.Show("HTTP " & CStr(result.StatusCode) & " " & result.ReasonPhrase, "Find Seasons failed")
+                MessageBox.Show("HTTP " & result.StatusCode & " " & result.ReasonPhrase, "Find Seasons failed")
                 Return
             End If
 
@@ -210,7 +210,7 @@ Public Class frmSettings
         Try
             Dim result As ApiResult = Await ApiClient.GetAsync(ApiClient.ApiEnvironment.Prod, "/public/leagues/" & leagueGuid & "/teams")
             If Not result.IsSuccess Then
-                MessageBox.Show("HTTP " & CStr(result.StatusCode) & " " & result.ReasonPhrase, "Find Teams failed")
+                MessageBox.Show("HTTP " & result.StatusCode & " " & result.ReasonPhrase, "Find Teams failed")
                 Return
             End If
 
